@@ -1095,7 +1095,7 @@ Public Class Faktura
         document.UseCmykColor = True
 
         ' The first argument selects Unicode text, which Lithuanian letters need.
-        Dim pdfRenderer As PdfDocumentRenderer = New PdfDocumentRenderer(True, PdfSharp.Pdf.PdfFontEmbedding.Default)
+        Dim pdfRenderer As PdfDocumentRenderer = New PdfDocumentRenderer(True)
         pdfRenderer.Document = document
         pdfRenderer.RenderDocument()
 

@@ -432,7 +432,7 @@ Public Class Form1
     Private Sub TikrintiArYraAtnaujinimųToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TikrintiArYraAtnaujinimųToolStripMenuItem.Click
         Try
             Dim request As System.Net.HttpWebRequest
-            request = System.Net.WebRequest.Create("https://updates.example/faktura/version")
+            request = System.Net.WebRequest.Create(My.Settings.atnaujinimuAdresas)
             Dim response As System.Net.HttpWebResponse
             response = request.GetResponse()
             Dim sr As System.IO.StreamReader = New System.IO.StreamReader(response.GetResponseStream())
