@@ -878,7 +878,7 @@ Public Class Faktura
                 totalsRow.Cells(0).AddParagraph(My.Resources.PDFResources.pvm + " " + (Me.pvmProcentas / (10 ^ fakturosTikslumas)).ToString + " %")
                 ' Example: viso 100.00, pvmProcentas 2100 and tikslumas 2 give 100 * 2100 / 10^4 =
                 ' 21.00.
-                Dim pvmSuma As Decimal = Math.Round((viso * Me.pvmProcentas) / ((10) ^ (fakturosTikslumas + 2)), 2, MidpointRounding.AwayFromZero)
+                Dim pvmSuma As Decimal = Math.Round((viso * Me.pvmProcentas) / CDec(10 ^ (fakturosTikslumas + 2)), 2, MidpointRounding.AwayFromZero)
                 Dim pvmSumaString As String
                 If Me.arKreditine = True Then
                     pvmSumaString = Format(pvmSuma, "-0.00")
@@ -1247,7 +1247,7 @@ Public Class Faktura
             ' The label divides by 100, so 2100 prints as 21 %.
             row.Cells(0).AddParagraph(My.Resources.PDFResources.pvm + " " + (Me.pvmProcentas / 100).ToString + " %")
             ' Example at tikslumas 2: 180.00 * 2100 / 10^4 = 37.80.
-            Dim pvmSuma As Decimal = Math.Round(sumaSuNuolaida * Me.pvmProcentas / 10 ^ (fakturosTikslumas + 2), 2, MidpointRounding.AwayFromZero)
+            Dim pvmSuma As Decimal = Math.Round(sumaSuNuolaida * Me.pvmProcentas / CDec(10 ^ (fakturosTikslumas + 2)), 2, MidpointRounding.AwayFromZero)
             Dim pvmSumaString As String
             If Me.arKreditine = True Then
                 pvmSumaString = Format(pvmSuma, "-0.00")
@@ -1398,7 +1398,7 @@ Public Class Faktura
             ' equal to net.
             If EinamaImone.arPvmMoketojas = True Then
                 'PVM suma
-                pvm = Math.Round((sumaBePVMdisc * (Me.pvmProcentas / 10 ^ (fakturosTikslumas + 2))), 2, MidpointRounding.AwayFromZero)
+                pvm = Math.Round((sumaBePVMdisc * (Me.pvmProcentas / CDec(10 ^ (fakturosTikslumas + 2)))), 2, MidpointRounding.AwayFromZero)
                 'suma su pvm
                 sumaSuPVM = sumaBePVMdisc + pvm
             Else
@@ -1525,7 +1525,7 @@ Public Class Faktura
             Dim sumaSuPVM As Decimal = 0.0
             If EinamaImone.arPvmMoketojas = True Then
                 'PVM suma
-                pvm = Math.Round((sumaBePVMdisc * (Me.pvmProcentas / 10 ^ (fakturosTikslumas + 2))), 2, MidpointRounding.AwayFromZero)
+                pvm = Math.Round((sumaBePVMdisc * (Me.pvmProcentas / CDec(10 ^ (fakturosTikslumas + 2)))), 2, MidpointRounding.AwayFromZero)
                 'suma su pvm
                 sumaSuPVM = sumaBePVMdisc + pvm
             Else

@@ -6,6 +6,7 @@ Namespace My
 
         Private Sub MyApplication_Startup(sender As Object, e As ApplicationServices.StartupEventArgs) Handles Me.Startup
             pataisytiNustatymus()
+            ' PDFsharp finds no fonts on Linux by itself.
             PdfSharp.Fonts.GlobalFontSettings.FontResolver = New PdfSharp.Snippets.Font.FailsafeFontResolver()
         End Sub
 

@@ -1,0 +1,20 @@
+Public Class GavejasTests
+    <Fact>
+    Public Sub GavejasIrasomasAtnaujinamasIrTrinamas()
+        ImoneSuGaveju("555", "LT555")
+        Dim naujas As New Gavejas("Vardenis Pavardenis", "39001010000", "", "Klaipėda", "", "", "", "", "", True, "", "", "Paslaugų gavėjas")
+        Assert.True(naujas.iterptiIDB())
+        Assert.False(naujas.iterptiIDB())
+
+        Dim pakeistas As New Gavejas("Vardenis Pavardenis", "39001010000", "", "Šiauliai", "", "", "", "", "", True, "", "", "Paslaugų gavėjas")
+        Assert.True(pakeistas.atnaujinti())
+        Dim info As Object() = New Gavejas().gautiGavejaPagalKoda("39001010000")
+        Assert.Equal("Šiauliai", info(3).ToString())
+        Assert.Equal("1", info(9).ToString())
+        Assert.Equal("Paslaugų gavėjas", info(12).ToString())
+
+        Assert.True(New Gavejas().trintiPagalKoda("39001010000"))
+        Assert.Equal("", New Gavejas().gautiPavadinimaPagalKoda("39001010000"))
+        Assert.Equal("UAB Pirkėjas", New Gavejas().gautiPavadinimaPagalKoda("300000001"))
+    End Sub
+End Class
