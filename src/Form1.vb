@@ -438,6 +438,8 @@ Public Class Form1
             Dim sr As System.IO.StreamReader = New System.IO.StreamReader(response.GetResponseStream())
             ' Only the first line of the response is read as the version.
             Dim versija As String = sr.ReadLine()
+            ' Closing frees the connection; unclosed responses block the next checks.
+            response.Close()
 
             Dim senaVersija As String = Application.ProductVersion
 
