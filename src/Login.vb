@@ -111,6 +111,8 @@ Public Class Login
             Else
                 MessageBox.Show("Norėdami tęsti, privalote pasirinkti kur saugosite duomenų bazės failą!")
                 Application.Exit()
+                ' Exit only ends the message loop; without a database there is nothing more to load.
+                Exit Sub
             End If
         End If
         Dim tmpImone As New Imone
