@@ -166,10 +166,21 @@ Public Class FakturaTests
     <Fact>
     Public Sub PardavejasBePvmKodo()
         ImoneSuGaveju("456", "")
-        Dim forma = IrasytiFaktura("040", {({"Paslauga", "vnt", "30", "2"})})
-        Assert.Equal("6000/0/0", Sumos("040"))
-        Dim tekstas As String = Spausdinti(forma, "040")
-        forma.Dispose()
+        Dim logotipas As String = Path.Combine(katalogas, "logo.png")
+        Using paveikslas As New Drawing.Bitmap(40, 20)
+            paveikslas.Save(logotipas, Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Faktura2016.My.MySettings.Default.LogotipoKelias = logotipas
+        Dim tekstas As String
+        Try
+            Dim forma = IrasytiFaktura("040", {({"Paslauga", "vnt", "30", "2"})})
+            Assert.Equal("6000/0/0", Sumos("040"))
+            tekstas = Spausdinti(forma, "040")
+            forma.Dispose()
+        Finally
+            Faktura2016.My.MySettings.Default.LogotipoKelias = ""
+        End Try
+        Assert.Contains("/Subtype/Image", File.ReadAllText(Path.Combine(katalogas, "AB040.pdf"), Text.Encoding.GetEncoding(28591)))
         Assert.Contains("SĄSKAITA FAKTŪRA", tekstas)
         Assert.DoesNotContain("PVM SĄSKAITA", tekstas)
         Assert.Matches("Bendra suma +60,00 EUR", tekstas)
