@@ -69,7 +69,6 @@ Partial Class Apie
         'btnGerai
         '
         Me.btnGerai.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btnGerai.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.btnGerai.Location = New System.Drawing.Point(247, 132)
         Me.btnGerai.Name = "btnGerai"
         Me.btnGerai.Size = New System.Drawing.Size(75, 23)

@@ -15,9 +15,8 @@ Friend Module Pagalbine
     ''' </summary>
     Friend Function NaujaDuomenuBaze() As String
         If Not paruosta Then
-            ' As the program's Startup handler does.
-            Faktura2016.My.MyApplication.pataisytiNustatymus()
-            PdfSharp.Fonts.GlobalFontSettings.FontResolver = New PdfSharp.Snippets.Font.FailsafeFontResolver()
+            ' The program's own start-up.
+            Faktura2016.My.MyApplication.paruosti()
             paruosta = True
         End If
         Dim kelias As String = Path.Combine(Path.GetTempPath(), "faktura-test-" & Guid.NewGuid().ToString("N") & ".db")
