@@ -17,4 +17,12 @@ Public Class GavejasTests
         Assert.Equal("", New Gavejas().gautiPavadinimaPagalKoda("39001010000"))
         Assert.Equal("UAB Pirkėjas", New Gavejas().gautiPavadinimaPagalKoda("300000001"))
     End Sub
+
+    <Fact>
+    Public Sub GavejoSuFakturaNegalimaIstrinti()
+        ImoneSuGaveju("556", "LT556")
+        Vykdyti("INSERT INTO Fakturos_556 (serija, numeris, pirkejas, saskaitosdata) VALUES ('AB', '1', '300000001', '2026-12-15')")
+        Assert.False(New Gavejas().trintiPagalKoda("300000001"))
+        Assert.Equal("UAB Pirkėjas", New Gavejas().gautiPavadinimaPagalKoda("300000001"))
+    End Sub
 End Class
