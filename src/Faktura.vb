@@ -1204,9 +1204,9 @@ Public Class Faktura
             row.Cells(0).AddParagraph(My.Resources.PDFResources.nuolaida)
         End If
         row.Cells(4).Format.Alignment = ParagraphAlignment.Right
-        ' The stored discount is divided by 100, so 1550 becomes 15.5. CStr and Decimal.Parse both
-        ' use the current culture, so the decimal separator round-trips.
-        Dim nuolaida As Decimal = Decimal.Parse(CStr((Me.fakturosNuolaida / 100)))
+        ' The stored discount is divided by 10^tikslumas, so 1550 at 2 becomes 15.5. CStr and
+        ' Decimal.Parse both use the current culture, so the decimal separator round-trips.
+        Dim nuolaida As Decimal = Decimal.Parse(CStr((Me.fakturosNuolaida / (10 ^ fakturosTikslumas))))
         Dim nuolaidosString As String = String.Empty
         If Me.arProcentineFakturNuolaida = 0 Then
             nuolaidosString = Format(nuolaida, "-0.00")
@@ -1244,8 +1244,8 @@ Public Class Faktura
             row.Cells(0).Format.Font.Bold = True
             row.Cells(0).Format.Alignment = ParagraphAlignment.Right
             row.Cells(0).Borders.Visible = False
-            ' The label divides by 100, so 2100 prints as 21 %.
-            row.Cells(0).AddParagraph(My.Resources.PDFResources.pvm + " " + (Me.pvmProcentas / 100).ToString + " %")
+            ' The label unscales the rate: 2100 at tikslumas 2 prints as 21 %.
+            row.Cells(0).AddParagraph(My.Resources.PDFResources.pvm + " " + (Me.pvmProcentas / (10 ^ fakturosTikslumas)).ToString + " %")
             ' Example at tikslumas 2: 180.00 * 2100 / 10^4 = 37.80.
             Dim pvmSuma As Decimal = Math.Round(sumaSuNuolaida * Me.pvmProcentas / CDec(10 ^ (fakturosTikslumas + 2)), 2, MidpointRounding.AwayFromZero)
             Dim pvmSumaString As String
@@ -1356,7 +1356,7 @@ Public Class Faktura
                     kiekis = Helper.stringToIntegerForDB(dr.Cells("colKiekis").Value.ToString, fakturosTikslumas) / (10 ^ fakturosTikslumas)
                     'nuolaida
                     If dr.Cells.Count = 7 Then
-                        nuolaida = Helper.stringToIntegerForDB(dr.Cells("colNuolaida").Value.ToString, fakturosTikslumas) / (10 ^ fakturosTikslumas)
+                        nuolaida = Helper.stringToIntegerForDB(Convert.ToString(dr.Cells("colNuolaida").Value), fakturosTikslumas) / (10 ^ fakturosTikslumas)
                         If Me.arProcentineDetalNuolaida <> 0 Then
                             ' Percentage line discount: price 10.00, quantity 3 and 5 % give 30.00
                             ' - 1.50 = 28.50, rounded to tikslumas decimals.
@@ -1377,9 +1377,9 @@ Public Class Faktura
             If Me.arNuolaidaFakturai <> 0 Then
                 If Me.arProcentineFakturNuolaida <> 0 Then
                     ' fakturosNuolaida holds the percentage scaled by 10^tikslumas. With tikslumas
-                    ' 2 and 10 % stored as 1000: 200.00 * 1000 / 100 = 2000, and dividing by 100
+                    ' 2 and 10 % stored as 1000: 200.00 * 1000 / 10^2 = 2000, and dividing by 100
                     ' takes 20.00 off.
-                    sumaBePVMdisc -= Math.Round(sumaBePVMdisc * Me.fakturosNuolaida / 10 ^ fakturosTikslumas, fakturosTikslumas, MidpointRounding.AwayFromZero) / 10 ^ fakturosTikslumas
+                    sumaBePVMdisc -= Math.Round(sumaBePVMdisc * Me.fakturosNuolaida / 10 ^ fakturosTikslumas, fakturosTikslumas, MidpointRounding.AwayFromZero) / 100
                 Else
                     ' Fixed invoice discount: a stored 1550 at tikslumas 2 takes 15.50 off.
                     sumaBePVMdisc -= Me.fakturosNuolaida / (10 ^ fakturosTikslumas)
@@ -1498,7 +1498,7 @@ Public Class Faktura
                     kiekis = Helper.stringToIntegerForDB(dr.Cells("colKiekis").Value.ToString, fakturosTikslumas) / (10 ^ fakturosTikslumas)
                     'nuolaida
                     If dr.Cells.Count = 7 Then
-                        nuolaida = Helper.stringToIntegerForDB(dr.Cells("colNuolaida").Value.ToString, fakturosTikslumas) / (10 ^ fakturosTikslumas)
+                        nuolaida = Helper.stringToIntegerForDB(Convert.ToString(dr.Cells("colNuolaida").Value), fakturosTikslumas) / (10 ^ fakturosTikslumas)
                         If Me.arProcentineDetalNuolaida <> 0 Then
                             sumaBePVMdisc += Math.Round(kainaBePVM * kiekis - kainaBePVM * kiekis * nuolaida / 100.0, fakturosTikslumas, MidpointRounding.AwayFromZero)
                         Else
@@ -1513,7 +1513,7 @@ Public Class Faktura
 
             If Me.arNuolaidaFakturai <> 0 Then
                 If Me.arProcentineFakturNuolaida <> 0 Then
-                    sumaBePVMdisc -= Math.Round(sumaBePVMdisc * Me.fakturosNuolaida / 10 ^ fakturosTikslumas, fakturosTikslumas, MidpointRounding.AwayFromZero) / 10 ^ fakturosTikslumas
+                    sumaBePVMdisc -= Math.Round(sumaBePVMdisc * Me.fakturosNuolaida / 10 ^ fakturosTikslumas, fakturosTikslumas, MidpointRounding.AwayFromZero) / 100
                 Else
                     sumaBePVMdisc -= Me.fakturosNuolaida / (10 ^ fakturosTikslumas)
                 End If

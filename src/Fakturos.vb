@@ -184,6 +184,7 @@ Public Class Fakturos
         txtValiuta.ReadOnly = False
         txtPVMProcentas.ReadOnly = False
         cmbNuolaida.Enabled = True
+        cmbTikslumas.Enabled = True
         checkProcentineNuolaida.AutoCheck = True
         txtNuolaidosDydis.ReadOnly = False
         DataGridView2.ReadOnly = False
@@ -283,9 +284,11 @@ Public Class Fakturos
         checkApmoketa.Checked = False
         checkAtvirkstinisPVM.Checked = False
         checkIsankstine.Checked = False
+        checkKreditine.Checked = False
         ' The binding is removed first because Rows.Clear throws while the grid is data-bound.
         DataGridView2.DataSource = Nothing
         DataGridView2.Rows.Clear()
+        uzkrautiSumas()
 
         If Not EinamaImone.arPvmMoketojas Then
             nePvmMoketojasNustatymai()
@@ -405,7 +408,7 @@ Public Class Fakturos
                 visosFakturosNuolaidaBUI = 0
             End If
             nuolaidosTipasKKI = 1
-            visosFakturosNuolaidaKKI = Helper.stringToIntegerForDB(txtNuolaidosDydis.Text, 2)
+            visosFakturosNuolaidaKKI = Helper.stringToIntegerForDB(txtNuolaidosDydis.Text, sumosTikslumas)
         End If
 
         Dim arApmoketa As Integer = 0
@@ -445,8 +448,9 @@ Public Class Fakturos
             Return
         End If
 
-        uzkrautiFakturas()
+        ' The list's tab is shown first: a hidden grid makes its columns anew when it appears.
         tabcontrolFakturos.SelectTab(0)
+        If uzkrautiFakturas() Then formatuotiStulpelius()
     End Sub
 
     ''' <summary>
@@ -772,6 +776,10 @@ Public Class Fakturos
         uzkrautiSerijaIrNumeri()
     End Sub
     Friend Sub uzpildytiFakturosDuomenimis(ByVal pasirinktosFakturosSerija As String, ByVal pasirinktosFakturosNumeris As String)
+        ' Rows left in the grid, such as those of an invoice just saved, are cleared first, as in
+        ' isvalytiLaukelius.
+        DataGridView2.DataSource = Nothing
+        DataGridView2.Rows.Clear()
         Dim fakt As New Faktura
         Dim gautasMasyvas() As Object
 
@@ -987,7 +995,7 @@ Public Class Fakturos
             Dim fakt As New Faktura
             If fakt.trintiPagalSerijaIrNumeri(selSerija, selNumeris) Then
                 MessageBox.Show("Faktūra ištrinta.")
-                uzkrautiFakturas()
+                If uzkrautiFakturas() Then formatuotiStulpelius()
             Else
                 MessageBox.Show("Klaida trinant faktūrą!")
             End If

@@ -35,7 +35,7 @@ Public Class FakturaTests
                 forma.DataGridView2.Rows.Add(eilute(0), eilute(1), eilute(2), eilute(3))
             End If
         Next
-        forma.gautiFakturosDuomenisIsFormos()
+        Assert.Empty(UzdarantPranesimus(Sub() forma.gautiFakturosDuomenisIsFormos()))
         Return forma
     End Function
 
@@ -116,6 +116,39 @@ Public Class FakturaTests
         suma.Dispose()
         Assert.Matches("Viso nuolaidų +-2,00 EUR", tekstas)
         Assert.Matches("Suma be PVM +28,00 EUR", tekstas)
+    End Sub
+
+    <Fact>
+    Public Sub TusciaEilutesNuolaidaIrIkelimasTojePatFormoje()
+        ImoneSuGaveju("123", "LT123")
+        Dim forma = IrasytiFaktura("012", {({"Darbas", "val", "10", "3", "5"}), ({"Medžiagos", "vnt", "20", "1", Nothing})}, nuolaida:=1, procentine:=True)
+        Assert.Equal("4850/1019/5869", Sumos("012"))
+        Assert.Equal(0L, Uzklausa("SELECT nuolaidaeilutei FROM " & EinamaImone.fakturuDetalizacijuLentele & " WHERE numeris='012' AND eilutesnumeris=2"))
+
+        forma.uzkrautiTabPerziurai("AB", "012")
+        Assert.Equal(2, forma.DataGridView2.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        Assert.Equal(28.5D, CDec(forma.DataGridView2.Rows(0).Cells(6).Value))
+        Assert.Equal("48,50", forma.txtSuma.Text)
+        forma.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub FakturosNuolaidaKaiTikslumasTrys()
+        ImoneSuGaveju("123", "LT123")
+        Faktura2016.My.MySettings.Default.tikslumas = 3
+        Dim tekstas As String
+        Try
+            Dim forma = IrasytiFaktura("022", {({"Darbas", "val", "100", "2"})}, nuolaida:=2, procentine:=True, fakturosNuolaida:="10")
+            Assert.Equal("180000/37800/217800", Sumos("022"))
+            tekstas = Spausdinti(forma, "022")
+            forma.Dispose()
+        Finally
+            Faktura2016.My.MySettings.Default.tikslumas = 2
+        End Try
+        Assert.Matches("Nuolaida, % +-10,00 %", tekstas)
+        Assert.Matches("Suma su nuolaida +180,00 EUR", tekstas)
+        Assert.Matches("PVM 21 % +37,80 EUR", tekstas)
+        Assert.Matches("Suma su PVM +217,80 EUR", tekstas)
     End Sub
 
     <Fact>
