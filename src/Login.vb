@@ -94,6 +94,7 @@ Public Class Login
     End Sub
     Private Sub btnNaujaImone_Click(sender As Object, e As EventArgs) Handles btnNaujaImone.Click
         NaujaImone.ShowDialog()
+        atnaujintiImoniuSarasa()
     End Sub
     Private Sub Login_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' The database location is chosen once. Settings are saved only on OK, so cancelling asks

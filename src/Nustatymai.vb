@@ -168,6 +168,7 @@ Public Class Nustatymai
         txtPasirasantysis.Text = EinamaImone.pasirasantysis
         txtPasirasanciojoPareigos.Text = EinamaImone.pareigos
         cmbKaipVadinti.Text = EinamaImone.kaipVadinti
+        checkArFizinis.Checked = (EinamaImone.arFizinisAsmuo = "1")
 
         ' Kiti - treciam tabpage
         txtIsankstinesSaskPavadinimas.Text = My.Settings.isankstinesSaskPav

@@ -34,4 +34,17 @@ Public Class NustatymaiTests
             nustatymai.Save()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub FizinioAsmensRekvizitaiRodoFizinisAsmuo()
+        NaujaDuomenuBaze()
+        Dim imone As New Imone
+        imone.sukurtiImoniuLentele()
+        SukurtiImone("888", "Jonas Jonaitis", "", fizinis:=True)
+        PasirinktiImone("888")
+        Dim forma As New Nustatymai
+        forma.Show()
+        Assert.True(forma.checkArFizinis.Checked)
+        forma.Dispose()
+    End Sub
 End Class

@@ -62,9 +62,10 @@ Friend Module Pagalbine
         PasirinktiImone(kodas)
     End Sub
 
-    Friend Sub SukurtiImone(kodas As String, pavadinimas As String, pvmKodas As String)
+    Friend Sub SukurtiImone(kodas As String, pavadinimas As String, pvmKodas As String, Optional fizinis As Boolean = False)
         Dim forma As New NaujaImone
         forma.Show()
+        forma.checkArFizinis.Checked = fizinis
         forma.txtKodas.Text = kodas
         forma.txtPavadinimas.Text = pavadinimas
         forma.txtPvmKodas.Text = pvmKodas
