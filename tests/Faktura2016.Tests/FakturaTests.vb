@@ -133,25 +133,6 @@ Public Class FakturaTests
     End Sub
 
     <Fact>
-    Public Sub FakturosNuolaidaKaiTikslumasTrys()
-        ImoneSuGaveju("123", "LT123")
-        Faktura2016.My.MySettings.Default.tikslumas = 3
-        Dim tekstas As String
-        Try
-            Dim forma = IrasytiFaktura("022", {({"Darbas", "val", "100", "2"})}, nuolaida:=2, procentine:=True, fakturosNuolaida:="10")
-            Assert.Equal("180000/37800/217800", Sumos("022"))
-            tekstas = Spausdinti(forma, "022")
-            forma.Dispose()
-        Finally
-            Faktura2016.My.MySettings.Default.tikslumas = 2
-        End Try
-        Assert.Matches("Nuolaida, % +-10,00 %", tekstas)
-        Assert.Matches("Suma su nuolaida +180,00 EUR", tekstas)
-        Assert.Matches("PVM 21 % +37,80 EUR", tekstas)
-        Assert.Matches("Suma su PVM +217,80 EUR", tekstas)
-    End Sub
-
-    <Fact>
     Public Sub FakturosNuolaidaProcentaisIrSuma()
         ImoneSuGaveju("123", "LT123")
         Dim procentais = IrasytiFaktura("020", {({"Darbas", "val", "100", "2"})}, nuolaida:=2, procentine:=True, fakturosNuolaida:="10")
@@ -169,6 +150,20 @@ Public Class FakturaTests
         suma.Dispose()
         Assert.Matches("Nuolaida +-15,50 EUR", tekstas)
         Assert.Matches("Suma su PVM +223,25 EUR", tekstas)
+
+        Faktura2016.My.MySettings.Default.tikslumas = 3
+        Try
+            Dim tikslumasTrys = IrasytiFaktura("022", {({"Darbas", "val", "100", "2"})}, nuolaida:=2, procentine:=True, fakturosNuolaida:="10")
+            Assert.Equal("180000/37800/217800", Sumos("022"))
+            tekstas = Spausdinti(tikslumasTrys, "022")
+            tikslumasTrys.Dispose()
+        Finally
+            Faktura2016.My.MySettings.Default.tikslumas = 2
+        End Try
+        Assert.Matches("Nuolaida, % +-10,00 %", tekstas)
+        Assert.Matches("Suma su nuolaida +180,00 EUR", tekstas)
+        Assert.Matches("PVM 21 % +37,80 EUR", tekstas)
+        Assert.Matches("Suma su PVM +217,80 EUR", tekstas)
     End Sub
 
     <Fact>
