@@ -451,7 +451,7 @@ Public Class Faktura
                                               End Sub
 
         Dim asmensKodas As Action = Sub()
-                                        If EinamaImone.arFizinisAsmuo = "1" And pardavejoKodas <> 0 Then
+                                        If EinamaImone.arFizinisAsmuo = "1" And pardavejoKodas <> "0" Then
                                             paragrafas.AddFormattedText(My.Resources.PDFResources.asmensKodas, TextFormat.Bold)
                                             paragrafas.AddTab()
                                             paragrafas.AddText(pardavejoKodas)

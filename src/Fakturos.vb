@@ -137,13 +137,15 @@ Public Class Fakturos
         Next
 
         ' The invoice-wide discount applies only in mode 2 and only when no line-discount columns
-        ' exist. Mode 2 puts "0" into txtNuolaidosDydis, so the parse has a number. Percent
-        ' example: 200 at 10 gives 200 - 20.00 = 180.
+        ' exist. A blank box or text that does not parse counts as 0. Percent example: 200 at 10
+        ' gives 200 - 20.00 = 180.
         If cmbNuolaida.SelectedIndex = 2 And arBuvoNuolaida = False Then
+            Dim nuolaidosDydis As Decimal
+            Decimal.TryParse(txtNuolaidosDydis.Text.Trim, nuolaidosDydis)
             If checkProcentineNuolaida.Checked = True Then
-                Suma -= Math.Round(Suma * Decimal.Parse(txtNuolaidosDydis.Text.Trim) / 100, 2, MidpointRounding.AwayFromZero)
+                Suma -= Math.Round(Suma * nuolaidosDydis / 100, 2, MidpointRounding.AwayFromZero)
             Else
-                Suma -= Decimal.Parse(txtNuolaidosDydis.Text.Trim)
+                Suma -= nuolaidosDydis
             End If
         End If
 
@@ -226,13 +228,11 @@ Public Class Fakturos
             Return
         End Try
         Dim sekantisNumeris As Integer = numCNV + 1
-        Dim sekancioIlgis As Integer = sekantisNumeris.ToString.Length
-        Dim tiksloIlgis As Integer = numerioIlgis - sekancioIlgis
 
         Try
-            ' Leading zeros come from the length difference, e.g. for "005": 6 has length 1,
-            ' tiksloIlgis is 3 - 1 = 2, and PadLeft(3) gives "006".
-            Dim apdorotasNumeris As String = sekantisNumeris.ToString.PadLeft(tiksloIlgis + 1, "0"c)
+            ' Leading zeros keep the last number's length, e.g. "005" gives "006" and "0012" gives
+            ' "0013". A longer number, as "999" to "1000", is not cut.
+            Dim apdorotasNumeris As String = sekantisNumeris.ToString.PadLeft(numerioIlgis, "0"c)
             txtFakturosNumeris.Text = apdorotasNumeris
         Catch ex As Exception
             Return
@@ -408,6 +408,10 @@ Public Class Fakturos
                 visosFakturosNuolaidaBUI = 0
             End If
             nuolaidosTipasKKI = 1
+            If txtNuolaidosDydis.Text.Trim <> "" And Not IsNumeric(Replace(txtNuolaidosDydis.Text, ".", ",")) Then
+                MessageBox.Show("Nuolaidos dydis turi būti skaičius!")
+                Return
+            End If
             visosFakturosNuolaidaKKI = Helper.stringToIntegerForDB(txtNuolaidosDydis.Text, sumosTikslumas)
         End If
 
@@ -641,9 +645,9 @@ Public Class Fakturos
             For Each dgvEilute As DataGridViewRow In DataGridView2.Rows
                 If dgvEilute.IsNewRow = False Then
                     Try
-                        kaina = Replace(dgvEilute.Cells(2).Value.ToString, ".", ",")
-                        kiekis = Replace(dgvEilute.Cells(3).Value.ToString, ".", ",")
-                        nuolaida = Replace(dgvEilute.Cells(5).Value.ToString, ".", ",")
+                        kaina = Replace(Convert.ToString(dgvEilute.Cells(2).Value), ".", ",")
+                        kiekis = Replace(Convert.ToString(dgvEilute.Cells(3).Value), ".", ",")
+                        nuolaida = Replace(Convert.ToString(dgvEilute.Cells(5).Value), ".", ",")
                     Catch ex As Exception
                     End Try
                     Dim kainaDecT As Decimal

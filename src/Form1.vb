@@ -374,10 +374,10 @@ Public Class Form1
 
     Private Sub menuGeneruoti_Click(sender As Object, e As EventArgs) Handles menuGeneruoti.Click
         Dim column As DataGridView = gautiMeniuIskvietusiDatagrid(DirectCast(sender, ToolStripItem))
-        ' If no row is selected, the message is shown inside atidarytiPasirinktaFakt, but this
-        ' call still runs.
+        ' If no row is selected, the message is shown inside atidarytiPasirinktaFakt and nothing
+        ' is generated.
         atidarytiPasirinktaFakt(column, False)
-        Fakturos.gautiFakturosDuomenisIsFormos()
+        If column.SelectedRows.Count <> 0 Then Fakturos.gautiFakturosDuomenisIsFormos()
     End Sub
 
     ''' <summary>
@@ -417,7 +417,7 @@ Public Class Form1
         ' The invoice is first opened for editing, then uzkrautiTabPagalEsama works on what is
         ' loaded.
         atidarytiPasirinktaFakt(column, True)
-        Fakturos.uzkrautiTabPagalEsama()
+        If column.SelectedRows.Count <> 0 Then Fakturos.uzkrautiTabPagalEsama()
     End Sub
 
     ''' <summary>

@@ -8,8 +8,9 @@ Public Class Gavejai
     Private Sub uzkrauti()
         If Not uzkrautiGavejus() Then
             MessageBox.Show("Klaida skaitant iš gavėjų lentelės!")
+        Else
+            formatuotiStulpelius()
         End If
-        formatuotiStulpelius()
     End Sub
     ''' <summary>
     ''' Returns True when the list loaded and False if opening the database or running the query

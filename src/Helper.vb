@@ -13,6 +13,7 @@ Module Helper
         Try
             convertedInteger = Integer.Parse(formatedString)
         Catch ex As Exception
+            Throw
         End Try
         Return convertedInteger
     End Function
@@ -39,7 +40,7 @@ Module Helper
         End If
         fakturosTikslumas = tikslumas
         ' Returns the amount scaled by 10^tikslumas. For example "7,3" at precision 2 gives 730.
-        ' Amounts whose scaled value exceeds 2147483647 cannot be parsed as Integer.
+        ' Amounts whose scaled value exceeds 2147483647 cannot be parsed as Integer and throw.
         Return stringToInteger(formatString(stringToConvert))
     End Function
 

@@ -11,11 +11,13 @@ Public Class FakturaTests
 
     ''' <summary>
     ''' Fills a new invoice in Fakturos for the recipient 300000001 and saves it. A row is name,
-    ''' unit, price, quantity and, with line discounts, the discount.
+    ''' unit, price, quantity and, with line discounts, the discount. pranesimai are the message
+    ''' boxes that the save is expected to show.
     ''' </summary>
     Private Function IrasytiFaktura(numeris As String, eilutes As String()(), Optional nuolaida As Integer = 0,
                                     Optional procentine As Boolean = False, Optional fakturosNuolaida As String = "0",
-                                    Optional kreditine As Boolean = False, Optional atvirkstinis As Boolean = False) As Fakturos
+                                    Optional kreditine As Boolean = False, Optional atvirkstinis As Boolean = False,
+                                    Optional pranesimai As String() = Nothing) As Fakturos
         Dim forma As New Fakturos
         forma.Show()
         forma.kurtiNaujaFaktura()
@@ -35,7 +37,7 @@ Public Class FakturaTests
                 forma.DataGridView2.Rows.Add(eilute(0), eilute(1), eilute(2), eilute(3))
             End If
         Next
-        Assert.Empty(UzdarantPranesimus(Sub() forma.gautiFakturosDuomenisIsFormos()))
+        Assert.Equal(If(pranesimai, {}), UzdarantPranesimus(Sub() forma.gautiFakturosDuomenisIsFormos()).ToArray())
         Return forma
     End Function
 
@@ -75,6 +77,47 @@ Public Class FakturaTests
         Assert.Equal(0L, Uzklausa("SELECT COUNT(*) FROM " & EinamaImone.fakturuLentele))
         Assert.Equal(0L, Uzklausa("SELECT COUNT(*) FROM " & EinamaImone.fakturuDetalizacijuLentele))
         forma.Dispose()
+
+        ' 2 500 000 kWh at precision 3 is more than a stored quantity can hold.
+        Faktura2016.My.MySettings.Default.tikslumas = 3
+        Try
+            IrasytiFaktura("002", {({"Elektra", "kWh", "0,123", "2500000"})}, pranesimai:={"Klaida įrašant faktūrą į duomenų bazę!"}).Dispose()
+        Finally
+            Faktura2016.My.MySettings.Default.tikslumas = 2
+        End Try
+        Assert.Equal(0L, Uzklausa("SELECT COUNT(*) FROM " & EinamaImone.fakturuLentele))
+    End Sub
+
+    <Fact>
+    Public Sub NaujaFakturaGaunaKitaNumeri()
+        ImoneSuGaveju("123", "LT123")
+        IrasytiFaktura("0012", {({"Darbas", "val", "10", "1"})}).Dispose()
+        Dim nauja As New Fakturos
+        nauja.Show()
+        nauja.kurtiNaujaFaktura()
+        Assert.Equal("AB", nauja.txtFakturosSerija.Text)
+        Assert.Equal("0013", nauja.txtFakturosNumeris.Text)
+        nauja.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' The main window's menu with no row marked says so and neither prints nor copies an invoice.
+    ''' </summary>
+    <Fact>
+    Public Sub MeniuBePazymetosEilutes()
+        ImoneSuGaveju("123", "LT123")
+        Dim langas = Faktura2016.My.MyProject.Forms.Form1
+        langas.Show()
+        ' As a right click on the grid opens it: under Mono, Show alone leaves SourceControl empty.
+        Dim atidaryti As Action = Sub()
+                                      GetType(ContextMenuStrip).GetMethod("SetSourceControl", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(langas.form1ContextMenu, {langas.sioMenesioFakturosDataGrid})
+                                      langas.form1ContextMenu.Show(langas.sioMenesioFakturosDataGrid, New Drawing.Point(5, 5))
+                                  End Sub
+        atidaryti()
+        Assert.Equal({"Nepasirinkta nei viena eilutė!"}, UzdarantPranesimus(Sub() langas.menuGeneruoti.PerformClick()).ToArray())
+        atidaryti()
+        Assert.Equal({"Nepasirinkta nei viena eilutė!"}, UzdarantPranesimus(Sub() langas.NaujaPagalPažymėtąToolStripMenuItem.PerformClick()).ToArray())
+        langas.Hide()
     End Sub
 
     <Theory>
@@ -130,6 +173,17 @@ Public Class FakturaTests
         Assert.Equal(28.5D, CDec(forma.DataGridView2.Rows(0).Cells(6).Value))
         Assert.Equal("48,50", forma.txtSuma.Text)
         forma.Dispose()
+
+        ' A discount chosen after the lines recounts them all; a line of text alone stays at 0.
+        Dim nauja As New Fakturos
+        nauja.Show()
+        nauja.kurtiNaujaFaktura()
+        nauja.DataGridView2.Rows.Add("Darbas", "val", "10", "3")
+        nauja.DataGridView2.Rows.Add("Pastaba")
+        nauja.cmbNuolaida.SelectedIndex = 2
+        Assert.Equal(0D, CDec(nauja.DataGridView2.Rows(1).Cells(4).Value))
+        Assert.Equal("30,00", nauja.txtSuma.Text)
+        nauja.Dispose()
     End Sub
 
     <Fact>
@@ -150,6 +204,12 @@ Public Class FakturaTests
         suma.Dispose()
         Assert.Matches("Nuolaida +-15,50 EUR", tekstas)
         Assert.Matches("Suma su PVM +223,25 EUR", tekstas)
+
+        Dim raides = IrasytiFaktura("023", {({"Darbas", "val", "100", "2"})}, nuolaida:=2, fakturosNuolaida:="abc", pranesimai:={"Nuolaidos dydis turi būti skaičius!"})
+        raides.checkProcentineNuolaida.Checked = True
+        Assert.Equal("200,00", raides.txtSuma.Text)
+        raides.Dispose()
+        Assert.Null(Uzklausa("SELECT numeris FROM " & EinamaImone.fakturuLentele & " WHERE numeris='023'"))
 
         Faktura2016.My.MySettings.Default.tikslumas = 3
         Try
@@ -193,7 +253,7 @@ Public Class FakturaTests
 
     <Fact>
     Public Sub PardavejasBePvmKodo()
-        ImoneSuGaveju("456", "")
+        ImoneSuGaveju("A456", "", fizinis:=True)
         Dim logotipas As String = Path.Combine(katalogas, "logo.png")
         Using paveikslas As New Drawing.Bitmap(40, 20)
             paveikslas.Save(logotipas, Drawing.Imaging.ImageFormat.Png)
@@ -211,6 +271,7 @@ Public Class FakturaTests
         Assert.Contains("/Subtype/Image", File.ReadAllText(Path.Combine(katalogas, "AB040.pdf"), Text.Encoding.GetEncoding(28591)))
         Assert.Contains("SĄSKAITA FAKTŪRA", tekstas)
         Assert.DoesNotContain("PVM SĄSKAITA", tekstas)
+        Assert.Matches("Asmens kodas: +A456", tekstas)
         Assert.Matches("Bendra suma +60,00 EUR", tekstas)
         Assert.Contains("Šešiasdešimt EUR 00 ct", tekstas)
     End Sub

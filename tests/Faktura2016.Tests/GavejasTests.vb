@@ -16,6 +16,17 @@ Public Class GavejasTests
         Assert.True(New Gavejas().trintiPagalKoda("39001010000"))
         Assert.Equal("", New Gavejas().gautiPavadinimaPagalKoda("39001010000"))
         Assert.Equal("UAB Pirkėjas", New Gavejas().gautiPavadinimaPagalKoda("300000001"))
+
+        ' A file that is no database: the list says so, and the form opens without an error.
+        File.WriteAllText(NaujaDuomenuBaze(), "ne duomenų bazė")
+        Dim sarasas As New Gavejai
+        Dim klaidos As New List(Of Exception)
+        Dim gaudyti As Threading.ThreadExceptionEventHandler = Sub(s, e) klaidos.Add(e.Exception)
+        AddHandler Application.ThreadException, gaudyti
+        Assert.Equal({"Klaida skaitant iš gavėjų lentelės!"}, UzdarantPranesimus(Sub() sarasas.Show()).ToArray())
+        RemoveHandler Application.ThreadException, gaudyti
+        sarasas.Dispose()
+        Assert.Empty(klaidos)
     End Sub
 
     <Fact>

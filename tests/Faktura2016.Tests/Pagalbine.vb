@@ -51,11 +51,11 @@ Friend Module Pagalbine
     ''' A database with the Imones table, the company added through NaujaImone (its three tables
     ''' included) and one recipient, then chosen in Login.
     ''' </summary>
-    Friend Sub ImoneSuGaveju(kodas As String, pvmKodas As String)
+    Friend Sub ImoneSuGaveju(kodas As String, pvmKodas As String, Optional fizinis As Boolean = False)
         NaujaDuomenuBaze()
         Dim imone As New Imone
         imone.sukurtiImoniuLentele()
-        SukurtiImone(kodas, "UAB Testas " & kodas, pvmKodas)
+        SukurtiImone(kodas, "UAB Testas " & kodas, pvmKodas, fizinis)
         Dim gavejas As New Gavejas("UAB Pirkėjas", "300000001", "LT300000001", "Kaunas", "SEB", "70440",
                                    "LT017044000000000001", "+37061111111", "pirkejas@example.lt", False, "Petras Petraitis", "vadybininkas", "Pirkėjas")
         Assert.True(gavejas.iterptiIDB())
