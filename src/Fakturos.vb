@@ -285,6 +285,7 @@ Public Class Fakturos
         checkAtvirkstinisPVM.Checked = False
         checkIsankstine.Checked = False
         checkKreditine.Checked = False
+        checkArPvmSf.Visible = False
         ' The binding is removed first because Rows.Clear throws while the grid is data-bound.
         DataGridView2.DataSource = Nothing
         DataGridView2.Rows.Clear()
@@ -869,9 +870,7 @@ Public Class Fakturos
             checkProcentineNuolaida.Checked = False
         End If
 
-        If gautasMasyvas(12).ToString = "0" And EinamaImone.arPvmMoketojas Then
-            checkArPvmSf.Visible = True
-        End If
+        checkArPvmSf.Visible = (gautasMasyvas(12).ToString = "0" And EinamaImone.arPvmMoketojas)
 
         Dim gav As New Gavejas
         Dim gavej As Object()

@@ -206,8 +206,6 @@ Public Class Nustatymai
             txtDuomenuBazesFailas.Text = pasirinktiDbDialog.FileName
             ' The restart happens only when the first tab's save button is pressed afterwards.
             arPerkrauti = True
-        Else
-            arPerkrauti = False
         End If
     End Sub
 
@@ -274,6 +272,7 @@ Public Class Nustatymai
             Dim xImg = PdfSharp.Drawing.XImage.FromFile(txtLogotipoKelias.Text)
             Dim aukstis As Double = xImg.PointHeight
             Dim plotis As Double = xImg.PointWidth
+            xImg.Dispose()
 
             ' PdfSharp gives the size in points (1/72 inch), so a 300 px image at 150 dpi is 144
             ' pt. Sizes above 3000 pt make the assignment throw, and the catch shows the error. If
