@@ -1351,9 +1351,9 @@ Public Class Faktura
             For Each dr As DataGridViewRow In rows
                 If dr.IsNewRow = False Then
                     'kaina
-                    kainaBePVM = Helper.stringToIntegerForDB(dr.Cells("colKaina").Value.ToString, fakturosTikslumas) / (10 ^ fakturosTikslumas)
+                    kainaBePVM = Helper.stringToIntegerForDB(Convert.ToString(dr.Cells("colKaina").Value), fakturosTikslumas) / (10 ^ fakturosTikslumas)
                     'kiekis
-                    kiekis = Helper.stringToIntegerForDB(dr.Cells("colKiekis").Value.ToString, fakturosTikslumas) / (10 ^ fakturosTikslumas)
+                    kiekis = Helper.stringToIntegerForDB(Convert.ToString(dr.Cells("colKiekis").Value), fakturosTikslumas) / (10 ^ fakturosTikslumas)
                     'nuolaida
                     If dr.Cells.Count = 7 Then
                         nuolaida = Helper.stringToIntegerForDB(Convert.ToString(dr.Cells("colNuolaida").Value), fakturosTikslumas) / (10 ^ fakturosTikslumas)
@@ -1493,9 +1493,9 @@ Public Class Faktura
             For Each dr As DataGridViewRow In rows
                 If dr.IsNewRow = False Then
                     'kaina
-                    kainaBePVM = Helper.stringToIntegerForDB(dr.Cells("colKaina").Value.ToString, fakturosTikslumas) / (10 ^ fakturosTikslumas)
+                    kainaBePVM = Helper.stringToIntegerForDB(Convert.ToString(dr.Cells("colKaina").Value), fakturosTikslumas) / (10 ^ fakturosTikslumas)
                     'kiekis
-                    kiekis = Helper.stringToIntegerForDB(dr.Cells("colKiekis").Value.ToString, fakturosTikslumas) / (10 ^ fakturosTikslumas)
+                    kiekis = Helper.stringToIntegerForDB(Convert.ToString(dr.Cells("colKiekis").Value), fakturosTikslumas) / (10 ^ fakturosTikslumas)
                     'nuolaida
                     If dr.Cells.Count = 7 Then
                         nuolaida = Helper.stringToIntegerForDB(Convert.ToString(dr.Cells("colNuolaida").Value), fakturosTikslumas) / (10 ^ fakturosTikslumas)

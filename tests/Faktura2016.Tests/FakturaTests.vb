@@ -59,9 +59,9 @@ Public Class FakturaTests
     <Fact>
     Public Sub FakturaIrasomaRedaguojamaApmokamaIrTrinama()
         ImoneSuGaveju("123", "LT123")
-        Dim forma = IrasytiFaktura("001", {({"Konsultacijos", "val", "50,5", "2"}), ({"Programavimas", "vnt", "20", "1"})})
+        Dim forma = IrasytiFaktura("001", {({"Konsultacijos", "val", "50,5", "2"}), ({"Programavimas", "vnt", "20", "1"}), ({"Pastaba", Nothing, Nothing, Nothing})})
         Assert.Equal("12100/2541/14641", Sumos("001"))
-        Assert.Equal(2L, Uzklausa("SELECT COUNT(*) FROM " & EinamaImone.fakturuDetalizacijuLentele & " WHERE numeris='001'"))
+        Assert.Equal(3L, Uzklausa("SELECT COUNT(*) FROM " & EinamaImone.fakturuDetalizacijuLentele & " WHERE numeris='001'"))
         Assert.Equal("5050", Uzklausa("SELECT kaina FROM " & EinamaImone.fakturuDetalizacijuLentele & " WHERE eilutesnumeris=1").ToString())
 
         forma.uzkrautiTabRedagavimui("AB", "001")
