@@ -9,12 +9,8 @@ Module Helper
 
     Private Function stringToInteger(stringToConvert As String) As Integer
         Dim formatedString = Replace(stringToConvert, ",", "") 'Replace comma with empty string
-        'First cast to int
-        Try
-            convertedInteger = Integer.Parse(formatedString)
-        Catch ex As Exception
-            Throw
-        End Try
+        'First cast to int; text that does not parse as Integer throws
+        convertedInteger = Integer.Parse(formatedString)
         Return convertedInteger
     End Function
 
