@@ -387,25 +387,24 @@ Public Class Faktura
         ' PDFResources strings are resolved through CurrentUICulture, so the culture set just
         ' above decides the language of every label from here on. An empty FKalba gives the
         ' invariant culture.
-        Dim fakturosPavBold As Integer
+        Dim fakturosPavBold As TextFormat
         If arKreditine = True Then
             paragrafas.AddText(My.Resources.PDFResources.kreditine & " ")
         End If
         If My.Settings.fakturosPavBold = True Then
-            ' Cast to TextFormat below: 1 is Bold, 3 is NotBold.
-            fakturosPavBold = 1
+            fakturosPavBold = TextFormat.Bold
         Else
-            fakturosPavBold = 3
+            fakturosPavBold = TextFormat.NotBold
         End If
         ' A prepayment invoice takes its heading from settings, whatever the VAT code.
         If arIsankstine = 0 Then
             If arPVMkodasEgzistuoja = True Then
-                paragrafas.AddFormattedText(My.Resources.PDFResources.pvmSaskaitaFaktura, CType(fakturosPavBold, TextFormat))
+                paragrafas.AddFormattedText(My.Resources.PDFResources.pvmSaskaitaFaktura, fakturosPavBold)
             Else
-                paragrafas.AddFormattedText(My.Resources.PDFResources.saskaitaFaktura, CType(fakturosPavBold, TextFormat))
+                paragrafas.AddFormattedText(My.Resources.PDFResources.saskaitaFaktura, fakturosPavBold)
             End If
         Else
-            paragrafas.AddFormattedText(My.Settings.isankstinesSaskPav, CType(fakturosPavBold, TextFormat))
+            paragrafas.AddFormattedText(My.Settings.isankstinesSaskPav, fakturosPavBold)
         End If
         paragrafas.Format.Alignment = ParagraphAlignment.Center
         paragrafas = s.AddParagraph()
@@ -431,9 +430,9 @@ Public Class Faktura
         Dim skirtumas As Func(Of String, Integer) = Function(lyginamasStr As String) As Integer
                                                         Dim ilgis As Integer = ilgioString()
                                                         If lyginamasStr.Length >= ilgis Then
-                                                            Return 5
+                                                            Return KIEKTARPU
                                                         Else
-                                                            Return ilgis - lyginamasStr.Length + 5
+                                                            Return ilgis - lyginamasStr.Length + KIEKTARPU
                                                         End If
 
                                                     End Function
