@@ -1073,9 +1073,9 @@ Public Class Faktura
             paragrafas.AddFormattedText(My.Resources.PDFResources.saskaitaIsrase, TextFormat.Bold)
             paragrafas.AddTab()
             If pareigos <> "" Then
-                paragrafas.AddText(CType(pareigos, String) + " ")
+                paragrafas.AddText(pareigos + " ")
             End If
-            paragrafas.AddText(CType(pasirasantysis, String))
+            paragrafas.AddText(pasirasantysis)
             paragrafas.AddLineBreak()
         End If
         If Me.gSaskaitosGavejas <> "" Or My.Settings.visadaSpausdintiGaunantiji = True Then
@@ -1083,9 +1083,9 @@ Public Class Faktura
             paragrafas.AddFormattedText(My.Resources.PDFResources.saskaitaGavo, TextFormat.Bold)
             paragrafas.AddTab()
             If Me.gSaskaitosGavejoPareigos <> "" Then
-                paragrafas.AddText(CType(Me.gSaskaitosGavejoPareigos, String) + " ")
+                paragrafas.AddText(Me.gSaskaitosGavejoPareigos + " ")
             End If
-            paragrafas.AddText(CType(Me.gSaskaitosGavejas, String))
+            paragrafas.AddText(Me.gSaskaitosGavejas)
         End If
 
 
@@ -1449,9 +1449,7 @@ Public Class Faktura
         Catch ex As Exception
             atnaujintiInfoTable = False
         Finally
-            If Not con Is Nothing Then
-                CType(con, IDisposable).Dispose()
-            End If
+            con.Dispose()
         End Try
         Return atnaujintiInfoTable
 
@@ -1571,9 +1569,7 @@ Public Class Faktura
         Catch ex As Exception
             irasytiFaktura = False
         Finally
-            If Not con Is Nothing Then
-                CType(con, IDisposable).Dispose()
-            End If
+            con.Dispose()
         End Try
         Return irasytiFaktura
 
@@ -1603,13 +1599,13 @@ Public Class Faktura
                     If String.IsNullOrEmpty(dr.Cells("colPavadinimas").Value) Then
                         pavadinimas = ""
                     Else
-                        pavadinimas = CType(dr.Cells("colPavadinimas").Value.ToString, String)
+                        pavadinimas = dr.Cells("colPavadinimas").Value.ToString
                     End If
                     'matavimo vienetai
                     If String.IsNullOrEmpty(dr.Cells("colMatVnt").Value) Then
                         matavimoVnt = ""
                     Else
-                        matavimoVnt = CType(dr.Cells("colMatVnt").Value.ToString, String)
+                        matavimoVnt = dr.Cells("colMatVnt").Value.ToString
                     End If
                     'kaina
                     If String.IsNullOrEmpty(dr.Cells("colKaina").Value) Then
@@ -1661,9 +1657,7 @@ Public Class Faktura
         Catch ex As Exception
             irasytiDetalizacija = False
         Finally
-            If Not con Is Nothing Then
-                CType(con, IDisposable).Dispose()
-            End If
+            con.Dispose()
         End Try
         Return irasytiDetalizacija
     End Function
