@@ -355,20 +355,20 @@ Public Class Faktura
 
         Dim ArYraLogotipas As Boolean = False
         If My.Settings.LogotipoKelias <> "" Then
-            Dim ant As MigraDoc.DocumentObjectModel.Shapes.Image = s.AddImage(My.Settings.LogotipoKelias)
+            Dim logotipas As MigraDoc.DocumentObjectModel.Shapes.Image = s.AddImage(My.Settings.LogotipoKelias)
             If My.Settings.logotipoLygiavimas = "Kairėje" Then
-                ant.Left = MigraDoc.DocumentObjectModel.Shapes.ShapePosition.Left
+                logotipas.Left = MigraDoc.DocumentObjectModel.Shapes.ShapePosition.Left
             ElseIf My.Settings.logotipoLygiavimas = "Dešinėje" Then
-                ant.Left = MigraDoc.DocumentObjectModel.Shapes.ShapePosition.Right
+                logotipas.Left = MigraDoc.DocumentObjectModel.Shapes.ShapePosition.Right
             ElseIf My.Settings.logotipoLygiavimas = "Centre" Then
-                ant.Left = MigraDoc.DocumentObjectModel.Shapes.ShapePosition.Center
+                logotipas.Left = MigraDoc.DocumentObjectModel.Shapes.ShapePosition.Center
             End If
             ' Width and height from settings are given in points.
             If My.Settings.originalusLogoDydis = False Then
-                ant.Width = My.Settings.logoPlotis.ToString + "Pt"
-                ant.Height = My.Settings.logoAukstis.ToString + "Pt"
+                logotipas.Width = My.Settings.logoPlotis.ToString + "Pt"
+                logotipas.Height = My.Settings.logoAukstis.ToString + "Pt"
             End If
-            ant.LockAspectRatio = True
+            logotipas.LockAspectRatio = True
             ArYraLogotipas = True
         End If
 
@@ -810,7 +810,7 @@ Public Class Faktura
         visoString = visoString + " " + Me.valiuta
 
         'DISCOUNT
-        Dim nuolaidosSumaBePVM As Decimal = 0
+        Dim visoSuPVM As Decimal = 0
         Dim sumosStulpelis As Integer
         Dim nuolaidosStulpelis As Integer
         If arNuolaidosStulpelis = True Then
@@ -860,9 +860,9 @@ Public Class Faktura
             totalsRow.Cells(sumosStulpelis).AddParagraph(visoString)
             If Me.arNuolaidaFakturai = 1 Then
                 totalsRow = lentele.AddRow()
-                ' nuolaidosSumaBePVM receives the gross total after the invoice discount; the sum
-                ' in words uses it.
-                nuolaidosSumaBePVM = pridetiFakturosNuolaiduEilutes(totalsRow, lentele, viso, True)
+                ' visoSuPVM receives the gross total after the invoice discount; the sum in
+                ' words uses it.
+                visoSuPVM = pridetiFakturosNuolaiduEilutes(totalsRow, lentele, viso, True)
             Else
                 totalsRow = lentele.AddRow()
                 If arNuolaidosStulpelis = True Then
@@ -898,14 +898,13 @@ Public Class Faktura
                 totalsRow.Cells(0).Borders.Visible = False
 
                 totalsRow.Cells(0).AddParagraph(My.Resources.PDFResources.sumaSuPVM)
-                ' Despite its name, this now holds net plus VAT, which is the amount the sum in
-                ' words prints.
-                nuolaidosSumaBePVM = viso + pvmSuma
+                ' Net plus VAT, the amount the sum in words prints.
+                visoSuPVM = viso + pvmSuma
                 Dim sumaSuPVMstring As String
                 If Me.arKreditine = True Then
-                    sumaSuPVMstring = Format(nuolaidosSumaBePVM, "-0.00")
+                    sumaSuPVMstring = Format(visoSuPVM, "-0.00")
                 Else
-                    sumaSuPVMstring = Format(nuolaidosSumaBePVM, "0.00")
+                    sumaSuPVMstring = Format(visoSuPVM, "0.00")
                 End If
                 sumaSuPVMstring = sumaSuPVMstring + " " + Me.valiuta
                 totalsRow.Cells(sumosStulpelis).Format.Alignment = ParagraphAlignment.Right
@@ -965,18 +964,18 @@ Public Class Faktura
         If arPVMkodasEgzistuoja = True Then
             ' ConvertDouble returns "PER_DIDELIS" when the amount is too large; in that case the
             ' label is left with no text after it.
-            If SLTconverterLT.ConvertDouble(nuolaidosSumaBePVM, valiuta) <> "PER_DIDELIS" Then
+            If SLTconverterLT.ConvertDouble(visoSuPVM, valiuta) <> "PER_DIDELIS" Then
                 If My.Settings.FKalba = "lt-LT" Then
                     If arKreditine = True Then
-                        paragrafas.AddText("Minus " + SLTconverterLT.ConvertDouble(nuolaidosSumaBePVM, valiuta))
+                        paragrafas.AddText("Minus " + SLTconverterLT.ConvertDouble(visoSuPVM, valiuta))
                     Else
-                        paragrafas.AddText(SLTconverterLT.ConvertDouble(nuolaidosSumaBePVM, valiuta))
+                        paragrafas.AddText(SLTconverterLT.ConvertDouble(visoSuPVM, valiuta))
                     End If
                 ElseIf My.Settings.FKalba = "en-US" Then
                     If arKreditine = True Then
-                        paragrafas.AddText("Minus " + SLTconverterEN.ConvertDouble(nuolaidosSumaBePVM, valiuta))
+                        paragrafas.AddText("Minus " + SLTconverterEN.ConvertDouble(visoSuPVM, valiuta))
                     Else
-                        paragrafas.AddText(SLTconverterEN.ConvertDouble(nuolaidosSumaBePVM, valiuta))
+                        paragrafas.AddText(SLTconverterEN.ConvertDouble(visoSuPVM, valiuta))
 
                     End If
                 ElseIf My.Settings.FKalba = "" Then
@@ -985,15 +984,15 @@ Public Class Faktura
                     paragrafas.AddLineBreak()
                     paragrafas.AddLineBreak()
                     If arKreditine = True Then
-                        paragrafas.AddText("Minus " + SLTconverterLT.ConvertDouble(nuolaidosSumaBePVM, valiuta))
+                        paragrafas.AddText("Minus " + SLTconverterLT.ConvertDouble(visoSuPVM, valiuta))
                     Else
-                        paragrafas.AddText(SLTconverterLT.ConvertDouble(nuolaidosSumaBePVM, valiuta))
+                        paragrafas.AddText(SLTconverterLT.ConvertDouble(visoSuPVM, valiuta))
                     End If
                     paragrafas.AddLineBreak()
                     If arKreditine = True Then
-                        paragrafas.AddText("Minus " + SLTconverterEN.ConvertDouble(nuolaidosSumaBePVM, valiuta))
+                        paragrafas.AddText("Minus " + SLTconverterEN.ConvertDouble(visoSuPVM, valiuta))
                     Else
-                        paragrafas.AddText(SLTconverterEN.ConvertDouble(nuolaidosSumaBePVM, valiuta))
+                        paragrafas.AddText(SLTconverterEN.ConvertDouble(visoSuPVM, valiuta))
                     End If
                 End If
             End If
