@@ -123,7 +123,7 @@ Public Class Fakturos
             arBuvoNuolaida = True
         End If
         Dim Suma As Decimal = 0
-        Dim sumabepvm As Decimal = 0
+        Dim pvmSuma As Decimal = 0
         Dim sumasupvm As Decimal = 0
         For Each eilute As DataGridViewRow In DataGridView2.Rows
 
@@ -150,17 +150,17 @@ Public Class Fakturos
         End If
 
         Try
-            ' Here sumabepvm receives the VAT amount shown in txtPVMSuma, computed from the sum
-            ' before it is rounded. A VAT percent that does not parse leaves it at 0. Example:
+            ' The VAT amount shown in txtPVMSuma is computed from the sum before it is
+            ' rounded. A VAT percent that does not parse leaves it at 0. Example:
             ' Suma 10.005 at 21 gives VAT 2.10, Suma 10.01 and total 12.11.
-            sumabepvm = Math.Round(Suma * Decimal.Parse(txtPVMProcentas.Text.Trim) / 100, 2, MidpointRounding.AwayFromZero)
+            pvmSuma = Math.Round(Suma * Decimal.Parse(txtPVMProcentas.Text.Trim) / 100, 2, MidpointRounding.AwayFromZero)
         Catch ex As Exception
         End Try
         ' Invoice totals always show 2 decimals, whatever cmbTikslumas holds.
         Suma = Math.Round(Suma, 2, MidpointRounding.AwayFromZero)
-        sumasupvm = Suma + sumabepvm
+        sumasupvm = Suma + pvmSuma
         txtSuma.Text = Suma.ToString("N2")
-        txtPVMSuma.Text = sumabepvm.ToString("N2")
+        txtPVMSuma.Text = pvmSuma.ToString("N2")
         txtVisoSuma.Text = sumasupvm.ToString("N2")
     End Sub
 
@@ -330,7 +330,7 @@ Public Class Fakturos
         Dim gBankoSask As String = txtGBankosask.Text.Trim
         Dim gTelefonasFax As String = txtGTelefonas.Text.Trim
         Dim gElPastas As String = txtGElpastas.Text.Trim
-        Dim gasme As String = txtGGavo.Text.Trim
+        Dim gSaskaitosGavejas As String = txtGGavo.Text.Trim
         Dim gAtstovauja As String = txtGPareigos.Text.Trim
         Dim FizinisAsmuo As Boolean = checkGavejasFizinis.Checked
         Dim FNumeris As String = txtFakturosNumeris.Text.Trim
@@ -373,47 +373,47 @@ Public Class Fakturos
         ' The VAT percent is stored scaled by the invoice precision. uzpildytiFakturosDuomenimis
         ' divides by 10^tikslumas to read it back.
         Dim pvmVnt As Integer = Helper.stringToIntegerForDB(gPvmProcentas.ToString, sumosTikslumas)
-        Dim nuolaidosTipas As Integer
-        Dim eilutesNuolaida As Integer
-        Dim visosFakturosNuolaidaBUI As Integer
-        Dim nuolaidosTipasKKI As Integer
-        Dim visosFakturosNuolaidaKKI As Integer
+        Dim arNuolaidaDetalizacijoje As Integer
+        Dim arProcentineDetalNuolaida As Integer
+        Dim arProcentineFakturNuolaida As Integer
+        Dim arNuolaidaFakturai As Integer
+        Dim fakturosNuolaida As Integer
 
 
-        ' Discount encoding: index 0 leaves all five values at 0. Index 1 sets nuolaidosTipas to
-        ' 1, and eilutesNuolaida to 1 for a percent discount. Index 2 sets nuolaidosTipasKKI to 1
-        ' and visosFakturosNuolaidaBUI to 1 for a percent discount, and puts the scaled amount in
-        ' visosFakturosNuolaidaKKI.
+        ' Discount encoding: index 0 leaves all five values at 0. Index 1 sets
+        ' arNuolaidaDetalizacijoje to 1, and arProcentineDetalNuolaida to 1 for a percent discount.
+        ' Index 2 sets arNuolaidaFakturai to 1 and arProcentineFakturNuolaida to 1 for a percent
+        ' discount, and puts the scaled amount in fakturosNuolaida.
         If cmbNuolaida.SelectedIndex = 0 Then
-            nuolaidosTipas = 0
-            eilutesNuolaida = 0
-            visosFakturosNuolaidaBUI = 0
-            nuolaidosTipasKKI = 0
-            visosFakturosNuolaidaKKI = 0
+            arNuolaidaDetalizacijoje = 0
+            arProcentineDetalNuolaida = 0
+            arProcentineFakturNuolaida = 0
+            arNuolaidaFakturai = 0
+            fakturosNuolaida = 0
         ElseIf cmbNuolaida.SelectedIndex = 1 Then
-            nuolaidosTipas = 1
+            arNuolaidaDetalizacijoje = 1
             If checkProcentineNuolaida.Checked = True Then
-                eilutesNuolaida = 1
+                arProcentineDetalNuolaida = 1
             Else
-                eilutesNuolaida = 0
+                arProcentineDetalNuolaida = 0
             End If
-            visosFakturosNuolaidaBUI = 0
-            nuolaidosTipasKKI = 0
-            visosFakturosNuolaidaKKI = 0
+            arProcentineFakturNuolaida = 0
+            arNuolaidaFakturai = 0
+            fakturosNuolaida = 0
         ElseIf cmbNuolaida.SelectedIndex = 2 Then
-            nuolaidosTipas = 0
-            eilutesNuolaida = 0
+            arNuolaidaDetalizacijoje = 0
+            arProcentineDetalNuolaida = 0
             If checkProcentineNuolaida.Checked = True Then
-                visosFakturosNuolaidaBUI = 1
+                arProcentineFakturNuolaida = 1
             Else
-                visosFakturosNuolaidaBUI = 0
+                arProcentineFakturNuolaida = 0
             End If
-            nuolaidosTipasKKI = 1
+            arNuolaidaFakturai = 1
             If txtNuolaidosDydis.Text.Trim <> "" And Not IsNumeric(Replace(txtNuolaidosDydis.Text, ".", ",")) Then
                 MessageBox.Show("Nuolaidos dydis turi būti skaičius!")
                 Return
             End If
-            visosFakturosNuolaidaKKI = Helper.stringToIntegerForDB(txtNuolaidosDydis.Text, sumosTikslumas)
+            fakturosNuolaida = Helper.stringToIntegerForDB(txtNuolaidosDydis.Text, sumosTikslumas)
         End If
 
         Dim arApmoketa As Integer = 0
@@ -431,9 +431,9 @@ Public Class Fakturos
             arAtvirkstinisPVM = 1
         End If
 
-        Dim Gfaktura As New Faktura(gPav, gKodas, gPvmKodas, gAdresas, gBankas, gBankoKodas, gBankoSask, gTelefonasFax, gElPastas, gasme, gAtstovauja,
+        Dim Gfaktura As New Faktura(gPav, gKodas, gPvmKodas, gAdresas, gBankas, gBankoKodas, gBankoSask, gTelefonasFax, gElPastas, gSaskaitosGavejas, gAtstovauja,
                     FNumeris, FSerija, FData, fApmokDiena, fValiuta, pvmVnt, DataGridView2.Rows, arYraKreditne, FPastabos,
-                    FizinisAsmuo, nuolaidosTipas, eilutesNuolaida, nuolaidosTipasKKI, visosFakturosNuolaidaBUI, visosFakturosNuolaidaKKI, arApmoketa, sumosTikslumas, arIsankstineSaskaita, arAtvirkstinisPVM, False, False)
+                    FizinisAsmuo, arNuolaidaDetalizacijoje, arProcentineDetalNuolaida, arNuolaidaFakturai, arProcentineFakturNuolaida, fakturosNuolaida, arApmoketa, sumosTikslumas, arIsankstineSaskaita, arAtvirkstinisPVM, False, False)
         ' The caption of tabNaujas doubles as the mode: "Nauja" inserts, "Redaguoti" updates, and
         ' "Peržiūrėti" only builds the PDF and returns without reloading the list. These strings
         ' must match the ones set in kurtiNaujaFaktura, uzkrautiTabRedagavimui,
