@@ -961,20 +961,20 @@ Public Class Fakturos
     End Sub
 
     Private Sub nustatytiDatagridTiksluma()
-        DataGridView2.Columns(2).DefaultCellStyle.Format = "N" + cmbTikslumas.Text.ToString
+        DataGridView2.Columns(2).DefaultCellStyle.Format = "N" + cmbTikslumas.Text
         ' With precision 2, an empty cell shows as "0,00".
-        DataGridView2.Columns(2).DefaultCellStyle.NullValue = "0," + String.Join("", Enumerable.Repeat("0", CInt(cmbTikslumas.Text.ToString)))
-        DataGridView2.Columns(3).DefaultCellStyle.Format = "N" + cmbTikslumas.Text.ToString
-        DataGridView2.Columns(3).DefaultCellStyle.NullValue = "0," + String.Join("", Enumerable.Repeat("0", CInt(cmbTikslumas.Text.ToString)))
-        DataGridView2.Columns(4).DefaultCellStyle.Format = "N" + cmbTikslumas.Text.ToString
-        DataGridView2.Columns(4).DefaultCellStyle.NullValue = "0," + String.Join("", Enumerable.Repeat("0", CInt(cmbTikslumas.Text.ToString)))
+        DataGridView2.Columns(2).DefaultCellStyle.NullValue = "0," + String.Join("", Enumerable.Repeat("0", CInt(cmbTikslumas.Text)))
+        DataGridView2.Columns(3).DefaultCellStyle.Format = "N" + cmbTikslumas.Text
+        DataGridView2.Columns(3).DefaultCellStyle.NullValue = "0," + String.Join("", Enumerable.Repeat("0", CInt(cmbTikslumas.Text)))
+        DataGridView2.Columns(4).DefaultCellStyle.Format = "N" + cmbTikslumas.Text
+        DataGridView2.Columns(4).DefaultCellStyle.NullValue = "0," + String.Join("", Enumerable.Repeat("0", CInt(cmbTikslumas.Text)))
 
         ' Columns 5 and 6 exist only while the line-discount columns are present.
         If DataGridView2.Columns.Contains("colNuolaida") = True Then
-            DataGridView2.Columns(5).DefaultCellStyle.Format = "N" + cmbTikslumas.Text.ToString
-            DataGridView2.Columns(5).DefaultCellStyle.NullValue = "0," + String.Join("", Enumerable.Repeat("0", CInt(cmbTikslumas.Text.ToString)))
-            DataGridView2.Columns(6).DefaultCellStyle.Format = "N" + cmbTikslumas.Text.ToString
-            DataGridView2.Columns(6).DefaultCellStyle.NullValue = "0," + String.Join("", Enumerable.Repeat("0", CInt(cmbTikslumas.Text.ToString)))
+            DataGridView2.Columns(5).DefaultCellStyle.Format = "N" + cmbTikslumas.Text
+            DataGridView2.Columns(5).DefaultCellStyle.NullValue = "0," + String.Join("", Enumerable.Repeat("0", CInt(cmbTikslumas.Text)))
+            DataGridView2.Columns(6).DefaultCellStyle.Format = "N" + cmbTikslumas.Text
+            DataGridView2.Columns(6).DefaultCellStyle.NullValue = "0," + String.Join("", Enumerable.Repeat("0", CInt(cmbTikslumas.Text)))
         End If
 
     End Sub
