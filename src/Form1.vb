@@ -337,8 +337,8 @@ Public Class Form1
     End Sub
 
     Private Sub menuPerziureti_Click(sender As Object, e As EventArgs) Handles menuPerziureti.Click
-        Dim column As DataGridView = gautiMeniuIskvietusiDatagrid(DirectCast(sender, ToolStripItem))
-        atidarytiPasirinktaFakt(column, False)
+        Dim datagrid As DataGridView = gautiMeniuIskvietusiDatagrid(DirectCast(sender, ToolStripItem))
+        atidarytiPasirinktaFakt(datagrid, False)
     End Sub
 
     Private Sub sioMenesioFakturosDataGrid_CellMouseUp(sender As Object, e As DataGridViewCellMouseEventArgs) Handles sioMenesioFakturosDataGrid.CellMouseUp
@@ -360,8 +360,8 @@ Public Class Form1
     End Sub
 
     Private Sub menuRedaguoti_Click(sender As Object, e As EventArgs) Handles menuRedaguoti.Click
-        Dim column As DataGridView = gautiMeniuIskvietusiDatagrid(DirectCast(sender, ToolStripItem))
-        atidarytiPasirinktaFakt(column, True)
+        Dim datagrid As DataGridView = gautiMeniuIskvietusiDatagrid(DirectCast(sender, ToolStripItem))
+        atidarytiPasirinktaFakt(datagrid, True)
     End Sub
 
     Private Function gautiMeniuIskvietusiDatagrid(ByRef sender As ToolStripItem) As DataGridView
@@ -373,11 +373,11 @@ Public Class Form1
     End Function
 
     Private Sub menuGeneruoti_Click(sender As Object, e As EventArgs) Handles menuGeneruoti.Click
-        Dim column As DataGridView = gautiMeniuIskvietusiDatagrid(DirectCast(sender, ToolStripItem))
+        Dim datagrid As DataGridView = gautiMeniuIskvietusiDatagrid(DirectCast(sender, ToolStripItem))
         ' If no row is selected, the message is shown inside atidarytiPasirinktaFakt and nothing
         ' is generated.
-        atidarytiPasirinktaFakt(column, False)
-        If column.SelectedRows.Count <> 0 Then Fakturos.gautiFakturosDuomenisIsFormos()
+        atidarytiPasirinktaFakt(datagrid, False)
+        If datagrid.SelectedRows.Count <> 0 Then Fakturos.gautiFakturosDuomenisIsFormos()
     End Sub
 
     ''' <summary>
@@ -385,10 +385,10 @@ Public Class Form1
     ''' </summary>
     Private Sub ApmokėtaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ApmokėtaToolStripMenuItem.Click
         Try
-            Dim column As DataGridView = gautiMeniuIskvietusiDatagrid(DirectCast(sender, ToolStripItem))
-            Dim rowIndex As Integer = column.SelectedRows.Item(0).Index
-            Dim pasirinktosFakturosSerija = CStr(column.Item(0, rowIndex).Value)
-            Dim pasirinktosFakturosNumeris = CStr(column.Item(1, rowIndex).Value)
+            Dim datagrid As DataGridView = gautiMeniuIskvietusiDatagrid(DirectCast(sender, ToolStripItem))
+            Dim rowIndex As Integer = datagrid.SelectedRows.Item(0).Index
+            Dim pasirinktosFakturosSerija = CStr(datagrid.Item(0, rowIndex).Value)
+            Dim pasirinktosFakturosNumeris = CStr(datagrid.Item(1, rowIndex).Value)
             Dim pazymeta As New Faktura
 
             If pazymeta.pazymetiKaipApmoketaPagalSerijaIrNumeri(pasirinktosFakturosSerija, pasirinktosFakturosNumeris, True) Then
@@ -413,11 +413,11 @@ Public Class Form1
     End Sub
 
     Private Sub NaujaPagalPažymėtąToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NaujaPagalPažymėtąToolStripMenuItem.Click
-        Dim column As DataGridView = gautiMeniuIskvietusiDatagrid(DirectCast(sender, ToolStripItem))
+        Dim datagrid As DataGridView = gautiMeniuIskvietusiDatagrid(DirectCast(sender, ToolStripItem))
         ' The invoice is first opened for editing, then uzkrautiTabPagalEsama works on what is
         ' loaded.
-        atidarytiPasirinktaFakt(column, True)
-        If column.SelectedRows.Count <> 0 Then Fakturos.uzkrautiTabPagalEsama()
+        atidarytiPasirinktaFakt(datagrid, True)
+        If datagrid.SelectedRows.Count <> 0 Then Fakturos.uzkrautiTabPagalEsama()
     End Sub
 
     ''' <summary>

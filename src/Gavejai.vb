@@ -17,7 +17,7 @@ Public Class Gavejai
     ''' throws.
     ''' </summary>
     Private Function uzkrautiGavejus() As Boolean
-        Dim nepavyko As Boolean = True
+        Dim pavyko As Boolean = True
         Using PrisijungimasPrieDB As New SQLiteConnection(My.Settings.connectionString)
             Try
                 PrisijungimasPrieDB.Open()
@@ -31,10 +31,10 @@ Public Class Gavejai
                     DataGridView1.DataSource = ds.Tables(0).DefaultView
                 End Using
             Catch ex As Exception
-                nepavyko = False
+                pavyko = False
             End Try
         End Using
-        Return nepavyko
+        Return pavyko
     End Function
     Private Sub formatuotiStulpelius()
         DataGridView1.Columns(0).HeaderText = "Pavadinimas"
@@ -108,10 +108,10 @@ Public Class Gavejai
             Exit Sub
         End If
 
-        Dim arPazymeta As Integer = DataGridView1.SelectedRows(0).Index
+        Dim eilutesIndeksas As Integer = DataGridView1.SelectedRows(0).Index
         ' Column 1 holds the code because of the column order in the SELECT in uzkrautiGavejus.
         ' Edit, delete and fill all use this value as the key.
-        Dim pagalKoda As String = DataGridView1.Item(1, arPazymeta).Value
+        Dim pagalKoda As String = DataGridView1.Item(1, eilutesIndeksas).Value
         Dim gavejas As New Gavejas
         ' The indexes 0 to 12 follow the field order of gautiGavejaPagalKoda. Index 9 is the
         ' natural-person flag, which counts as set only when it equals "1".
@@ -166,17 +166,17 @@ Public Class Gavejai
     End Sub
 
     Private Sub btnUzpildytiPagalGaveja_Click(sender As Object, e As EventArgs) Handles btnUzpildytiPagalGaveja.Click
-        Dim arPazymeta As Integer
+        Dim eilutesIndeksas As Integer
         Try
             ' SelectedRows(0) throws ArgumentOutOfRangeException when no row is selected. That
             ' exception is the only check for an empty selection here.
-            arPazymeta = DataGridView1.SelectedRows(0).Index
+            eilutesIndeksas = DataGridView1.SelectedRows(0).Index
         Catch ex As ArgumentOutOfRangeException
             MessageBox.Show("Nepasirinkta nei viena eilutė!")
             Exit Sub
         End Try
 
-        Dim pagalKoda As String = DataGridView1.Item(1, arPazymeta).Value
+        Dim pagalKoda As String = DataGridView1.Item(1, eilutesIndeksas).Value
         Dim gavejas As New Gavejas
         Dim info As Object() = gavejas.gautiGavejaPagalKoda(pagalKoda)
         ' Only the first open Fakturos form is filled. If none is open, the click does nothing.
@@ -211,8 +211,8 @@ Public Class Gavejai
             MessageBox.Show("Nepasirinkta nei viena eilutė!")
             Exit Sub
         End If
-        Dim arPazymeta As Integer = DataGridView1.SelectedRows(0).Index
-        Dim pagalKoda As String = DataGridView1.Item(1, arPazymeta).Value
+        Dim eilutesIndeksas As Integer = DataGridView1.SelectedRows(0).Index
+        Dim pagalKoda As String = DataGridView1.Item(1, eilutesIndeksas).Value
         Dim gavejas As New Gavejas
         If Not gavejas.trintiPagalKoda(pagalKoda) Then
             MessageBox.Show("Klaida trinant gavėją!")
