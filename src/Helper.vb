@@ -1,6 +1,5 @@
 Imports System.Text.RegularExpressions
 Module Helper
-    Dim convertedInteger As Integer
     ''' <summary>
     ''' This is shared module state. stringToIntegerForDB overwrites it, and stringToDecimal divides
     ''' by whatever value was set last.
@@ -10,12 +9,10 @@ Module Helper
     Private Function stringToInteger(stringToConvert As String) As Integer
         Dim formatedString = Replace(stringToConvert, ",", "") 'Replace comma with empty string
         'First cast to int; text that does not parse as Integer throws
-        convertedInteger = Integer.Parse(formatedString)
-        Return convertedInteger
+        Return Integer.Parse(formatedString)
     End Function
 
     Private Function formatString(stringToFormat As String) As String
-        Dim resultString As String = String.Empty
         ' This assumes a culture whose decimal separator is a comma. Digit grouping is off, so the
         ' only comma left is the decimal one. For example "12.5" becomes "12,5" and then "12,50".
         Return FormatNumber(Replace(stringToFormat, ".", ","), fakturosTikslumas, TriState.True, TriState.False, TriState.False)
